@@ -12,6 +12,7 @@ Module Esp8266
     Dim Joined As String
     Dim Mux As Integer
     Dim Server As TcpListener
+    Dim SendLink, SendLeft As Integer ' AT+CIPSEND: the link, and how many bytes still go to it
 
     Sub Main(ByVal args() As String)
         For Each pair In args
@@ -20,17 +21,16 @@ Module Esp8266
         Next
         Dim input = Console.OpenStandardInput()
         Dim line As New StringBuilder
-        Dim sendLink = 0, sendLeft = 0
         Dim data As New MemoryStream
         Dim b = input.ReadByte()
         Do While b >= 0
             Write(New Byte() {CByte(b)}) ' echo on
-            If sendLeft > 0 Then
+            If SendLeft > 0 Then
                 data.WriteByte(CByte(b))
-                sendLeft -= 1
-                If sendLeft = 0 Then
+                SendLeft -= 1
+                If SendLeft = 0 Then
                     Try
-                        Links(sendLink).GetStream().Write(data.ToArray(), 0, CInt(data.Length))
+                        Links(SendLink).GetStream().Write(data.ToArray(), 0, CInt(data.Length))
                         Answer("SEND OK")
                     Catch ex As Exception
                         Answer("SEND FAIL")
@@ -43,17 +43,7 @@ Module Esp8266
                 If text.EndsWith(vbCrLf) Then
                     line.Clear()
                     Dim start = text.IndexOf("AT")
-                    If start >= 0 Then
-                        Dim command = text.Substring(start, text.Length - start - 2)
-                        Dim send = Regex.Match(command, "^AT\+CIPSEND=([0-4]),(\d+)$")
-                        If send.Success AndAlso Links(CInt(send.Groups(1).Value)) IsNot Nothing Then
-                            sendLink = CInt(send.Groups(1).Value)
-                            sendLeft = CInt(send.Groups(2).Value)
-                            Write(Encoding.ASCII.GetBytes(vbCrLf & "OK" & vbCrLf & "> "))
-                        Else
-                            Execute(command)
-                        End If
-                    End If
+                    If start >= 0 Then Execute(text.Substring(start, text.Length - start - 2))
                 End If
             End If
             b = input.ReadByte()
@@ -122,6 +112,10 @@ Module Esp8266
                 client.Close()
                 Answer("ERROR")
             End Try
+        ElseIf Match(command, "^AT\+CIPSEND=([0-4]),(\d+)$", m) AndAlso Links(CInt(m.Groups(1).Value)) IsNot Nothing Then
+            SendLink = CInt(m.Groups(1).Value)
+            SendLeft = CInt(m.Groups(2).Value)
+            Write(Encoding.ASCII.GetBytes(vbCrLf & "OK" & vbCrLf & "> "))
         ElseIf Match(command, "^AT\+CIPCLOSE=([0-4])$", m) Then
             Answer(If(CloseLink(CInt(m.Groups(1).Value)), "OK", "ERROR"))
         ElseIf command = "AT+CIPSTATUS" Then
