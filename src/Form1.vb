@@ -283,7 +283,8 @@ Public Class Form1
         Timer1.Enabled = False
         SendString("AT+CIPSERVER=1,80" & vbCrLf)
         Do
-            If SerialPort1.BytesToRead > 0 Then
+            ' A closed port has no bytes to read: the loop waits for Stop server or a new Open Com.
+            If SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0 Then
                 Do
                     SerialPort1.Read(InPacket, 0, 1)
                     A = InPacket(0)
@@ -302,7 +303,7 @@ Public Class Form1
                         SendString("AT+CIPCLOSE=0" & vbCrLf)
                         NumInFeed += 1
                     End If
-                Loop While SerialPort1.BytesToRead <> 0
+                Loop While SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead <> 0
             End If
             Sleep(10)
             Application.DoEvents()

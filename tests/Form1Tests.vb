@@ -183,4 +183,17 @@ Public Class Form1Tests
         Assert.That(pages.Result, [Is].EqualTo({"Hello" & vbCrLf & " 0" & vbCrLf, "Hello" & vbCrLf & " 1" & vbCrLf}))
         Assert.That(Messages, [Is].EqualTo({"Server stopped"}))
     End Sub
+
+    <Test> Sub RunServerWithThePortClosedWaitsForStopServer()
+        Dim stopping As New Windows.Forms.Timer With {.Interval = 500}
+        AddHandler stopping.Tick,
+            Sub()
+                stopping.Stop()
+                Click("Button26")
+            End Sub
+        stopping.Start()
+        Click("Button24")
+        stopping.Dispose()
+        Assert.That(Messages, [Is].EqualTo({"Serial error", "Serial error", "Server stopped"}))
+    End Sub
 End Class
