@@ -210,8 +210,7 @@ Public Class Form1
         'Telnet Port: 2000
         SendString("AT+CIPSTART=4," & Chr(&H22) & "TCP" & Chr(&H22) _
         & "," & Chr(&H22) & "WWW.DARKERREALMS.ORG" & Chr(&H22) _
-        & "," & Chr(&H32) & Chr(&H30) & Chr(&H30) & Chr(&H30) _
-        & vbCrLf)
+        & ",2000" & vbCrLf)
 
     End Sub
 
@@ -236,8 +235,7 @@ Public Class Form1
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         SendString("AT+CIPSTART=4," & Chr(&H22) & "TCP" & Chr(&H22) _
         & "," & Chr(&H22) & "WWW.GOOGLE.COM" & Chr(&H22) _
-        & "," & Chr(&H38) & Chr(&H30) _
-        & vbCrLf)
+        & ",80" & vbCrLf)
 
     End Sub
 
