@@ -10,7 +10,6 @@ Public Class Form1
     End Sub
 
     Public Sub OpenComPort()
-        Dim objException As Exception
         Try
             SerialPort1.PortName = TextBox4.Text
             ' CInt throws on non-numeric text, which lands in the same message box as a busy port.
@@ -21,7 +20,7 @@ Public Class Form1
             SerialPort1.Open()
             ' Bytes that arrived before the open are thrown away.
             SerialPort1.DiscardInBuffer()
-        Catch objException
+        Catch ex As Exception
             MsgBox("Error opening serial port - is another program using the selected COM port?")
         End Try
     End Sub
