@@ -88,7 +88,7 @@ Public Class Form1
         ' don't worry about whether more arrive while doing this - can do that later
         Dim Bytesavailable As Integer
         Dim i As Integer
-        Dim J As Byte
+        Dim InByte As Byte
         If SerialPort1.IsOpen = True Then
             While True
                 If SerialPort1.BytesToRead = 0 Then Exit While ' end loop if no more chars
@@ -100,10 +100,10 @@ Public Class Form1
                 End If
                 SerialPort1.Read(InPacket, 0, Bytesavailable)
                 For i = 1 To Bytesavailable
-                    J = InPacket(i - 1)
+                    InByte = InPacket(i - 1)
                     ' Bytes of &H7F and above are dropped from the display.
-                    If J < &H7F Then ' if ascii
-                        TextBox1.Text = TextBox1.Text & Chr(J)
+                    If InByte < &H7F Then ' if ascii
+                        TextBox1.Text = TextBox1.Text & Chr(InByte)
                     End If
                 Next
             End While
@@ -270,7 +270,7 @@ Public Class Form1
     Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button24.Click
         ' server actually run from here
 
-        Dim A As Byte
+        Dim InByte As Byte
         Dim NumInFeed As Integer
         Dim Teststring As String
         Teststring = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
@@ -284,12 +284,12 @@ Public Class Form1
             If SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0 Then
                 Do
                     SerialPort1.Read(InPacket, 0, 1)
-                    A = InPacket(0)
-                    TextBox1.Text = TextBox1.Text & Chr(A)
+                    InByte = InPacket(0)
+                    TextBox1.Text = TextBox1.Text & Chr(InByte)
                     ' This is a sliding window. One byte is added and the first dropped, so the
                     ' length stays 26, and "GET" is found even when it arrives across separate
                     ' reads.
-                    Teststring = Mid(Teststring, 2) & Chr(A)
+                    Teststring = Mid(Teststring, 2) & Chr(InByte)
                     If Strings.Right(Teststring, 3) = "GET" Then
                         Sleep(500)
                         Send("Hello")
